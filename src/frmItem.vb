@@ -65,8 +65,9 @@ Public Class frmItem
     End Property
 
     Private Sub txtHour_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtHour.TextChanged
-        ' Empty or non-numeric text throws; a value outside 0–23 makes the Value setter throw.
-        numHour.Value = New Decimal(Integer.Parse(txtHour.Text))
+        ' Empty or non-numeric text, or a value outside 0–23, leaves the hour as it was.
+        Dim hval As Integer
+        If Integer.TryParse(txtHour.Text, hval) AndAlso hval >= numHour.Minimum AndAlso hval <= numHour.Maximum Then numHour.Value = New Decimal(hval)
     End Sub
 
     Private Sub numHour_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles numHour.ValueChanged
@@ -76,7 +77,8 @@ Public Class frmItem
 
     Private Sub txtMin_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtMin.TextChanged
         Dim dval As Integer
-        dval = Integer.Parse(txtMin.Text)
+        ' Empty or non-numeric text, or a value outside 0–59, leaves the minute as it was.
+        If Not Integer.TryParse(txtMin.Text, dval) OrElse dval < numMin.Minimum OrElse dval > numMin.Maximum Then Exit Sub
         ' Rounds down to a five-minute step, e.g. 37 gives Int(7.4) * 5 = 35.
         dval = CInt(Int(dval / 5) * 5)
         numMin.Value = New Decimal(dval)

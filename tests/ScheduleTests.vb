@@ -150,6 +150,9 @@ Public Class ScheduleTests
                       seen = Find(Of NumericUpDown)(dlg, "numHour").Value & " " & Find(Of NumericUpDown)(dlg, "numMin").Value & " " & Find(Of TextBox)(dlg, "txtMin").Text
                       Find(Of NumericUpDown)(dlg, "numHour").Value = 8
                       seen &= " " & Find(Of TextBox)(dlg, "txtHour").Text
+                      ' Text that is empty, not a number or out of range leaves the time as it was.
+                      For Each typed In {"", "x", "24"} : Find(Of TextBox)(dlg, "txtHour").Text = typed : Next
+                      For Each typed In {"", "x", "60"} : Find(Of TextBox)(dlg, "txtMin").Text = typed : Next
                       Find(Of TextBox)(dlg, "txtItem").Text = "x"
                       Find(Of Button)(dlg, "btnOk").PerformClick()
                   End Sub)
