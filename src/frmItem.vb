@@ -22,8 +22,8 @@ Public Class frmItem
         ' Set the fields directly, because ValueChanged does not fire when the value equals the
         ' current 0.
         ItemHour = h : ItemMin = m
-        numHour.Value = New Decimal(ItemHour)
-        numMin.Value = New Decimal(ItemMin)
+        numHour.Value = ItemHour
+        numMin.Value = ItemMin
         lblDate.Text = curDate.ToLongDateString
         txtItem.Text = txt
     End Sub
@@ -51,7 +51,7 @@ Public Class frmItem
         End Get
         Set(ByVal Value As Integer)
             ItemHour = Value
-            numHour.Value = New Decimal(ItemHour)
+            numHour.Value = ItemHour
         End Set
     End Property
     Property min() As Integer
@@ -60,14 +60,14 @@ Public Class frmItem
         End Get
         Set(ByVal Value As Integer)
             ItemMin = Value
-            numMin.Value = New Decimal(ItemMin)
+            numMin.Value = ItemMin
         End Set
     End Property
 
     Private Sub txtHour_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtHour.TextChanged
         ' Empty or non-numeric text, or a value outside 0–23, leaves the hour as it was.
         Dim hval As Integer
-        If Integer.TryParse(txtHour.Text, hval) AndAlso hval >= numHour.Minimum AndAlso hval <= numHour.Maximum Then numHour.Value = New Decimal(hval)
+        If Integer.TryParse(txtHour.Text, hval) AndAlso hval >= numHour.Minimum AndAlso hval <= numHour.Maximum Then numHour.Value = hval
     End Sub
 
     Private Sub numHour_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles numHour.ValueChanged
@@ -81,7 +81,7 @@ Public Class frmItem
         If Not Integer.TryParse(txtMin.Text, dval) OrElse dval < numMin.Minimum OrElse dval > numMin.Maximum Then Exit Sub
         ' Rounds down to a five-minute step, e.g. 37 gives Int(7.4) * 5 = 35.
         dval = CInt(Int(dval / 5) * 5)
-        numMin.Value = New Decimal(dval)
+        numMin.Value = dval
         txtMin.Text = dval.ToString
     End Sub
 

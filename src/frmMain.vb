@@ -1,7 +1,7 @@
 Public Class frmMain
 
     Const FILE_NAME As String = ".\\schedule"
-    Private curItemDate As Date = Nothing
+    Private curItemDate As Date
     Private curItemHour As Integer
     Private curItemMin As Integer
 
@@ -20,7 +20,6 @@ Public Class frmMain
 
         txtItem.Text = ""
         curItemDate = CalendarCtrl.SelectionStart.Date
-        dateNow = Nothing
         dateNow = Date.Now
         curItemHour = dateNow.Hour
         curItemMin = dateNow.Minute
@@ -70,7 +69,7 @@ Public Class frmMain
 
     Private Sub btnAddItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddItem.Click
         Dim dlg As frmItem
-        Dim dateNow As New Date()
+        Dim dateNow As Date
 
         dateNow = Date.Now
         dlg = New frmItem(curItemDate, dateNow.Hour, dateNow.Minute, "")
@@ -126,7 +125,6 @@ Public Class frmMain
         End If
 
         sItemText = chkListSched.Items(itemIndex).ToString
-        itemData = Nothing
         itemData = CalendarCtrl.SelectionStart
         ' Relies on the layout from AddItem: characters 0-1 are the hour, 3-4 the minute, and the
         ' text starts at index 6.
@@ -257,7 +255,6 @@ Public Class frmMain
         Dim selDateStr As String
         Dim dateNow As Date
 
-        dateNow = Nothing
         dateNow = CalendarCtrl.SelectionStart
         selDateStr = dateNow.Date.ToLongDateString & "の予定"
         grpSched.Text = selDateStr
@@ -318,7 +315,7 @@ Public Class frmMain
             If (str Is Nothing) Then Exit Do
             ' Each line gets CRLF appended, so a memo that did not end with a newline gains one
             ' after a save and reload.
-            msg = str.ToString & vbCrLf
+            msg = str & vbCrLf
             txtMemo.Text &= msg
         Loop
 
@@ -329,13 +326,12 @@ Public Class frmMain
     Private Sub mnuViewMonth_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuViewMonth.Click
 
         Dim commandLine As String
-        Dim retValue As Integer
 
         SaveItemData()      ' 日付データを保存する
         ' Str puts a leading space before positive numbers, so the year and month arguments are
         ' separated by two spaces.
         commandLine = "Monthly.exe " & Str(curItemDate.Year) & " " & Str(curItemDate.Month)
-        retValue = Shell(commandLine, AppWinStyle.NormalFocus)
+        Shell(commandLine, AppWinStyle.NormalFocus)
 
     End Sub
 
