@@ -98,7 +98,7 @@ Public Class frmMain
         Next
         ' SaveItemData writes nothing for an empty list, so the day's file is deleted here
         ' instead.
-        If ((chkListSched.Items.Count) < 1) Then
+        If (chkListSched.Items.Count < 1) Then
             System.IO.File.Delete(MakeItemFilename)
         Else
             SaveItemData()
@@ -119,7 +119,7 @@ Public Class frmMain
         Dim itemData As Date
 
         itemIndex = chkListSched.SelectedIndex
-        If ((itemIndex) < 0) Then
+        If (itemIndex < 0) Then
             MessageBox.Show("編集する項目を選択してください。")
             Exit Sub
         End If
@@ -153,7 +153,7 @@ Public Class frmMain
         EnableBtn()
 
         itemIndex = chkListSched.SelectedIndex
-        If ((itemIndex) < 0) Then Exit Sub
+        If (itemIndex < 0) Then Exit Sub
 
         itemText = chkListSched.Items.Item(itemIndex).ToString
         itemLen = itemText.Length()
@@ -263,13 +263,13 @@ Public Class frmMain
 
     Private Sub EnableBtn()
 
-        If ((chkListSched.SelectedIndex) < 0) Then
+        If (chkListSched.SelectedIndex < 0) Then
             btnEditItem.Enabled = False
         Else
             btnEditItem.Enabled = True
         End If
 
-        If ((chkListSched.CheckedItems.Count) < 1) Then
+        If (chkListSched.CheckedItems.Count < 1) Then
             btnDelItem.Enabled = False
         Else
             btnDelItem.Enabled = True
