@@ -116,7 +116,7 @@ Public Class frmMain
         Dim sItemText As String
         Dim dlg As frmItem
         Dim itemIndex As Integer
-        Dim itemData As Date
+        Dim itemDate As Date
 
         itemIndex = chkListSched.SelectedIndex
         If (itemIndex < 0) Then
@@ -125,14 +125,14 @@ Public Class frmMain
         End If
 
         sItemText = chkListSched.Items(itemIndex).ToString
-        itemData = CalendarCtrl.SelectionStart
+        itemDate = CalendarCtrl.SelectionStart
         ' Relies on the layout from AddItem: characters 0-1 are the hour, 3-4 the minute, and the
         ' text starts at index 6.
         sHour = Integer.Parse(sItemText.Substring(0, 2))
         sMin = Integer.Parse(sItemText.Substring(3, 2))
         sItemLen = sItemText.Length
         sItem = sItemText.Substring(6, (sItemLen - 6))
-        dlg = New frmItem(itemData, sHour, sMin, sItem)
+        dlg = New frmItem(itemDate, sHour, sMin, sItem)
         If (dlg.ShowDialog = DialogResult.OK) Then
             ' The old entry is removed and the edited one is appended, so it moves to the end of
             ' the list.
@@ -253,10 +253,10 @@ Public Class frmMain
 
     Private Sub DisplayDate()
         Dim selDateStr As String
-        Dim dateNow As Date
+        Dim selDate As Date
 
-        dateNow = CalendarCtrl.SelectionStart
-        selDateStr = dateNow.Date.ToLongDateString & "の予定"
+        selDate = CalendarCtrl.SelectionStart
+        selDateStr = selDate.Date.ToLongDateString & "の予定"
         grpSched.Text = selDateStr
 
     End Sub
@@ -301,7 +301,7 @@ Public Class frmMain
     End Sub
 
     Private Sub LoadMemoData()
-        Dim str As String
+        Dim line As String
         Dim filename As String = FILE_NAME & ".dat"
         Dim msg As String
 
@@ -311,11 +311,11 @@ Public Class frmMain
 
         Dim fs As System.IO.StreamReader = System.IO.File.OpenText(filename)
         Do
-            str = fs.ReadLine()
-            If (str Is Nothing) Then Exit Do
+            line = fs.ReadLine()
+            If (line Is Nothing) Then Exit Do
             ' Each line gets CRLF appended, so a memo that did not end with a newline gains one
             ' after a save and reload.
-            msg = str & vbCrLf
+            msg = line & vbCrLf
             txtMemo.Text &= msg
         Loop
 
