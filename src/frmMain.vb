@@ -1,6 +1,6 @@
 Public Class frmMain
 
-    Const FILE_NAME As String = ".\\schedule"
+    Const FILE_NAME As String = ".\schedule"
     Private curItemDate As Date
     Private curItemHour As Integer
     Private curItemMin As Integer
