@@ -57,7 +57,7 @@ Public Class frmMain
 
     Private Sub CalendarCtrl_DateChanged(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DateRangeEventArgs) Handles CalendarCtrl.DateChanged
 
-        ' Save before curItemDate changes at 258, because MakeItemFilename builds the file name
+        ' Save before curItemDate changes below, because MakeItemFilename builds the file name
         ' from curItemDate; the old day's entries go to the old day's file.
         SaveItemData()                ' 選択項目データを保存する
         txtItem.Text = ""
